@@ -36,6 +36,17 @@ Public Class frmMain
     'start monitoring
     dxvuCtrl.StartMonitoring()
   End Sub
+
+  Private Sub dxvuCtrl_PeakValues(ByVal leftSamples() As Short, ByVal rightSamples() As Short)
+    ' Left gives X, right gives Y (a positive sample is up); the newest dot replaces the oldest.
+    For i As Integer = 0 To leftSamples.Length - 1
+      Me.rectangles(Me.pointCounter) = New Rectangle(Me.screenWidthHalf + leftSamples(i) * Me.widthFactor - Me.dotSizeHalf,
+                                                     Me.screenHeightHalf - rightSamples(i) * Me.heightFactor - Me.dotSizeHalf,
+                                                     Me.dotSize, Me.dotSize)
+      Me.pointCounter = (Me.pointCounter + 1) Mod Me.rectangles.Length
+    Next
+    Me.Invalidate()
+  End Sub
 #End Region
 
 #Region "form events"
@@ -89,7 +100,7 @@ Public Class frmMain
 
     screenHeight = Me.Height
     screenHeightHalf = Me.Height / 2
-    heightFactor = screenWidth / 65536
+    heightFactor = screenHeight / 65536
 
     diagonalLength = Math.Sqrt(Me.Width ^ 2 + Me.Height ^ 2)
     ' Integer division; e.g. 800x600 gives diagonal 1000, dotSize 5, dotSizeHalf 2.5.
