@@ -75,7 +75,9 @@ Public Class frmMain
     e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
     e.Graphics.CompositingMode = Drawing2D.CompositingMode.SourceOver
 
-    e.Graphics.FillRectangles(New SolidBrush(Color.FromArgb(80, Color.LightGreen)), rectangles)
+    Using brush As New SolidBrush(Color.FromArgb(80, Color.LightGreen))
+      e.Graphics.FillRectangles(brush, rectangles)
+    End Using
 
 
 
